@@ -91,7 +91,7 @@ namespace JaldaRa.RssElements
             get { return _language; }
             set
             {
-                if (!Enum.IsDefined(typeof(RssLanguages), _language))
+                if (!Enum.IsDefined(typeof(RssLanguages), value))
                 {
                     throw new BraleroArgumentOutOfRangeException("Language", "Language value is not valid");
                 }
@@ -377,6 +377,7 @@ namespace JaldaRa.RssElements
                 {
                     Data.AppendLine(String.Format(@"<width>{0}</width>", this.Image.Width.ToString()));
                 }
+                Data.AppendLine(@"</image>");
             }
             #endregion
             #endregion

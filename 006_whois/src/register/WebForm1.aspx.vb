@@ -52,7 +52,7 @@ Public Class WebForm1
             StrSvr = "whois.afilias.info"
             StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
 
-        ElseIf (DDLstSuffix.SelectedItem.Value = ".IR" OrElse DDLstSuffix.SelectedItem.Value = ".CO.IR" OrElse DDLstSuffix.SelectedItem.Value = ".NET.IR" OrElse DDLstSuffix.SelectedItem.Value = "ID.IR") Then
+        ElseIf (DDLstSuffix.SelectedItem.Value = ".IR" OrElse DDLstSuffix.SelectedItem.Value = ".CO.IR" OrElse DDLstSuffix.SelectedItem.Value = ".NET.IR" OrElse DDLstSuffix.SelectedItem.Value = ".ID.IR") Then
             StrSvr = "whois.nic.ir"
             StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
         End If

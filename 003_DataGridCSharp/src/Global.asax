@@ -1,0 +1,1 @@
+<%@ Application Inherits="DataGrid_CSharp.Global" Language="C#" %>

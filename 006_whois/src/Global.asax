@@ -1,0 +1,1 @@
+<%@ Application Inherits="whois.Global" Language="C#" %>

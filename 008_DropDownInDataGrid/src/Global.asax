@@ -1,0 +1,1 @@
+<%@ Application Inherits="DropDownInDataGrid.Global" Language="C#" %>
