@@ -1,8 +1,7 @@
-<%@ Page Language="C#" EnableEventValidation="false" %>
+<%@ Page Language="C#" %>
 <%@ Register Assembly="Talnodex" Namespace="Talnodex" TagPrefix="Talnodex" %>
 <%@ Import Namespace="System.Data" %>
 <script runat="server">
-    // Event validation is off: the cells' Select$N postbacks are not registered for it.
     protected void Page_Load(object sender, EventArgs e)
     {
         if (IsPostBack) return;
