@@ -1,0 +1,108 @@
+Imports System.Linq
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports FarDatePrg
+Imports FarDatePrg.FarDatePrg
+Imports Xunit
+
+''' <summary>005_FarDatePrg's FarDate and its calendar, on the X display that xvfb-run gives.</summary>
+Public Class FarDateTests
+
+    ''' <summary>Hands a key to the text box's KeyPress handler with the caret at caret.</summary>
+    Private Shared Function Press(ByVal box As FarDate, ByVal key As Char, ByVal caret As Integer) As KeyPressEventArgs
+        box.MaskEdBox1.SelectionStart = caret
+        Dim args As New KeyPressEventArgs(key)
+        GetType(FarDate).GetMethod("MaskEdBox1_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {box.MaskEdBox1, args})
+        Return args
+    End Function
+
+    Private Shared Function DayButtons(ByVal calendar As FrmCalander) As List(Of Button)
+        Return calendar.PnlDays.Controls.OfType(Of Button)().ToList()
+    End Function
+
+    <Fact>
+    Public Sub ButtonOpensTheCalendarAndADayClickFillsTheBox()
+        Dim form As New Form
+        Dim box As New FarDate
+        form.Controls.Add(box)
+        form.Show()
+        box.SaleMali = "1403"
+        box.Fdate = "1403/07/"
+        ' As a user would: close the about form if it shows, then click day 15 of the calendar.
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                      If TypeOf open Is AboutPropertyForm Then open.Close()
+                                      If TypeOf open Is FrmCalander Then DayButtons(CType(open, FrmCalander)).Single(Function(b) b.Text = "15").PerformClick()
+                                  Next
+                              End Sub
+        user.Start()
+        box.CmdDate.PerformClick()
+        user.Stop()
+        Assert.Equal("1403/07/15", box.Fdate)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MiladiToShamsiConvertsKnownDates()
+        Dim box As New FarDate
+        Assert.Equal("1405/09/25", box.MiladiToShamsi(#12/16/2026#))
+        Assert.Equal("1300/01/01", box.MiladiToShamsi(#3/21/1921#))
+        Assert.Equal("1301/02/05", box.MiladiToShamsi(#3/21/1921#.AddDays(400)))
+    End Sub
+
+    <Fact>
+    Public Sub KeyRulesRefuseImpossibleMonthsAndDays()
+        Dim box As New FarDate
+        box.SaleMali = ""
+        box.Fdate = "1403/__/__"
+        Assert.True(Press(box, "2"c, 5).Handled)
+        Assert.False(Press(box, "1"c, 5).Handled)
+        box.Fdate = "1403/0_/__"
+        Assert.True(Press(box, "0"c, 6).Handled)
+        box.Fdate = "1403/07/3_"
+        Assert.True(Press(box, "1"c, 9).Handled)
+        box.Fdate = "1403/06/3_"
+        Assert.False(Press(box, "1"c, 9).Handled)
+    End Sub
+
+    <Fact>
+    Public Sub SpaceWritesTodayAndBackspaceClearsThePartUnderTheCaret()
+        Dim box As New FarDate
+        box.SaleMali = ""
+        Press(box, " "c, 0)
+        Assert.Equal(box.MiladiToShamsi(Date.Today), box.Fdate)
+        box.Fdate = "1403/07/15"
+        Press(box, ChrW(8), 9)
+        Assert.Equal("1403/07/", box.Fdate.Replace(" ", ""))
+        Press(box, ChrW(8), 6)
+        Assert.Equal("1403//", box.Fdate.Replace(" ", ""))
+        Press(box, ChrW(8), 2)
+        Assert.Equal("//", box.Fdate.Replace(" ", ""))
+    End Sub
+
+    <Fact>
+    Public Sub LockedBoxTakesNoKeyAndSaleMaliFixesTheYear()
+        Dim box As New FarDate
+        box.SaleMali = "1403"
+        Assert.Equal("1403/##/##", box.MaskEdBox1.Mask)
+        box.LockedFarDate = True
+        Assert.True(Press(box, "5"c, 5).Handled)
+    End Sub
+
+    <Fact>
+    Public Sub CalendarShowsTheMonthsLengthAndKeepsTheDateWhenClosed()
+        SaleJari = "1403" : MahMask = 7 : DayMask = 0 : FinalDate = "1403/07/__"
+        Dim calendar As New FrmCalander
+        calendar.Show()
+        Assert.Equal(30, DayButtons(calendar).Count)
+        calendar.Close()
+        Assert.Equal("1403/07/__", FinalDate)
+
+        MahMask = 0
+        calendar = New FrmCalander
+        calendar.Show()
+        Assert.Equal(31, DayButtons(calendar).Count)
+        calendar.Close()
+    End Sub
+End Class
