@@ -26,7 +26,7 @@ public class OrdersGridTests
     {
         WebForm page = WebForm.Get(Page);
         Assert.Contains(page.Rows("ChkRemove"), r => r[0] == "Sales" && r[1] == "Engine" && r[2] == "Piston");
-        Assert.Equal(new[] { "Sales", "Service", "Stores" }, page.Options[page.Name("Add_OrganDropDown")].Select(o => o.Value));
+        Assert.Equal(new[] { "Sales", "Service", "Stores" }, page.Options[page.Name("Add_OrganDropDown")]);
     }
 
     [Fact]
@@ -95,8 +95,8 @@ public class OrdersGridTests
     public void AnotherPartRefillsTheSubPartList()
     {
         WebForm page = WebForm.Get(Page);
-        Assert.Equal(new[] { "Piston", "Crankshaft", "Valve" }, page.Options[page.Name("Add_ModelDropDown")].Select(o => o.Value));
+        Assert.Equal(new[] { "Piston", "Crankshaft", "Valve" }, page.Options[page.Name("Add_ModelDropDown")]);
         page = page.Post(page.Name("Add_PieceDropDown"), "2", "__EVENTTARGET", page.Name("Add_PieceDropDown"));
-        Assert.Equal(new[] { "Clutch", "Gear set" }, page.Options[page.Name("Add_ModelDropDown")].Select(o => o.Value));
+        Assert.Equal(new[] { "Clutch", "Gear set" }, page.Options[page.Name("Add_ModelDropDown")]);
     }
 }

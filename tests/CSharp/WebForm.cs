@@ -16,8 +16,8 @@ public sealed class WebForm
     public readonly string Url;
     public readonly string Html;
     public readonly Dictionary<string, string> Fields = new Dictionary<string, string>();
-    /// <summary>Each select's options, value and text.</summary>
-    public readonly Dictionary<string, List<KeyValuePair<string, string>>> Options = new Dictionary<string, List<KeyValuePair<string, string>>>();
+    /// <summary>Each select's option texts.</summary>
+    public readonly Dictionary<string, List<string>> Options = new Dictionary<string, List<string>>();
 
     public WebForm(string url, string html)
     {
@@ -34,7 +34,7 @@ public sealed class WebForm
         {
             string name = Attr(select.Value, "name");
             var options = Regex.Matches(select.Value, "<option([^>]*)>(.*?)</option>").Cast<Match>().ToList();
-            Options[name] = options.Select(o => new KeyValuePair<string, string>(Attr(o.Groups[1].Value, "value"), WebUtility.HtmlDecode(o.Groups[2].Value))).ToList();
+            Options[name] = options.Select(o => WebUtility.HtmlDecode(o.Groups[2].Value)).ToList();
             Match chosen = options.FirstOrDefault(o => o.Groups[1].Value.Contains("selected")) ?? options.FirstOrDefault();
             if (chosen != null) Fields[name] = Attr(chosen.Groups[1].Value, "value");
         }
