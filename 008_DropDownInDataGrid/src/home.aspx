@@ -11,7 +11,7 @@
             var boxes = [], all = true;
             var inputs = document.getElementsByTagName('input');
             for (var i = 0; i < inputs.length; i++)
-                if (inputs[i].type == 'checkbox' && /ChkRemove$/.test(inputs[i].id)) boxes.push(inputs[i]);
+                if (inputs[i].type == 'checkbox' && /\$ChkRemove$/.test(inputs[i].name)) boxes.push(inputs[i]);
             for (var i = 0; i < boxes.length; i++) if (!boxes[i].checked) all = false;
             for (var i = 0; i < boxes.length; i++) boxes[i].checked = !all;
             return all ? 'انتخاب همه' : 'لغو انتخاب';

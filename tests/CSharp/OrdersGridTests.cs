@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Text.RegularExpressions;
 using Xunit;
 
 /// <summary>003_DataGridCSharp's orders grid, through the page that start.sh serves.</summary>
@@ -98,5 +99,18 @@ public class OrdersGridTests
         Assert.Equal(new[] { "Piston", "Crankshaft", "Valve" }, page.Options[page.Name("Add_ModelDropDown")]);
         page = page.Post(page.Name("Add_PieceDropDown"), "2", "__EVENTTARGET", page.Name("Add_PieceDropDown"));
         Assert.Equal(new[] { "Clutch", "Gear set" }, page.Options[page.Name("Add_ModelDropDown")]);
+    }
+
+    [Fact]
+    public void SelectAllScriptPicksEveryRowsBoxAsRendered()
+    {
+        WebForm page = WebForm.Get(Page);
+        // select_deselectAll() keeps the checkboxes whose attribute (id or name) matches its pattern.
+        Match test = Regex.Match(page.Html, @"/(.+?)/\.test\(inputs\[i\]\.(\w+)\)");
+        var picked = Regex.Matches(page.Html, "<input[^>]*type=\"checkbox\"[^>]*>").Cast<Match>()
+            .Where(box => Regex.IsMatch(Regex.Match(box.Value, "\\s" + test.Groups[2].Value + "=\"([^\"]*)\"").Groups[1].Value, test.Groups[1].Value))
+            .Select(box => Regex.Match(box.Value, "name=\"([^\"]*)\"").Groups[1].Value);
+        Assert.NotEmpty(page.Names("$ChkRemove"));
+        Assert.Equal(page.Names("$ChkRemove"), picked);
     }
 }

@@ -1,4 +1,5 @@
 Imports System.Linq
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ''' <summary>008_DropDownInDataGrid's orders grid, through the page that start.sh serves.</summary>
@@ -89,5 +90,17 @@ Public Class OrdersGridTests
         Assert.Equal({"Piston", "Crankshaft", "Valve"}, form.Options(form.Name("Add_ModelDropDown")))
         form = form.Post(form.Name("Add_PieceDropDown"), "2", "__EVENTTARGET", form.Name("Add_PieceDropDown"))
         Assert.Equal({"Clutch", "Gear set"}, form.Options(form.Name("Add_ModelDropDown")))
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllScriptPicksEveryRowsBoxAsRendered()
+        Dim form As WebForm = WebForm.Get(Page)
+        ' select_deselectAll() keeps the checkboxes whose attribute (id or name) matches its pattern.
+        Dim test As Match = Regex.Match(form.Html, "/(.+?)/\.test\(inputs\[i\]\.(\w+)\)")
+        Dim picked = Regex.Matches(form.Html, "<input[^>]*type=""checkbox""[^>]*>").Cast(Of Match)() _
+            .Where(Function(box) Regex.IsMatch(Regex.Match(box.Value, "\s" & test.Groups(2).Value & "=""([^""]*)""").Groups(1).Value, test.Groups(1).Value)) _
+            .Select(Function(box) Regex.Match(box.Value, "name=""([^""]*)""").Groups(1).Value)
+        Assert.NotEmpty(form.Names("$ChkRemove"))
+        Assert.Equal(form.Names("$ChkRemove"), picked)
     End Sub
 End Class
