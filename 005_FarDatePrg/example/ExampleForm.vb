@@ -1,6 +1,6 @@
 ''' <summary>
-''' A form with a FarDate and a text box to move the focus to. Space types today's date, F4 or the
-''' button opens the calendar.
+''' A form with a FarDate and a text box to move the focus to. F4 or the button opens the
+''' calendar.
 ''' </summary>
 Public Class ExampleForm
     Inherits Form
@@ -13,6 +13,7 @@ Public Class ExampleForm
         ClientSize = New Size(260, 90)
         DateBox.Location = New Point(20, 20)
         DateBox.CheckDate = True
+        DateBox.LockedFarDate = False
         NoteBox.Location = New Point(20, 55)
         NoteBox.Width = 200
         Controls.Add(DateBox)
