@@ -108,8 +108,8 @@ public class OrdersGridTests
         // select_deselectAll() keeps the checkboxes whose attribute (id or name) matches its pattern.
         Match test = Regex.Match(page.Html, @"/(.+?)/\.test\(inputs\[i\]\.(\w+)\)");
         var picked = Regex.Matches(page.Html, "<input[^>]*type=\"checkbox\"[^>]*>").Cast<Match>()
-            .Where(box => Regex.IsMatch(Regex.Match(box.Value, "\\s" + test.Groups[2].Value + "=\"([^\"]*)\"").Groups[1].Value, test.Groups[1].Value))
-            .Select(box => Regex.Match(box.Value, "name=\"([^\"]*)\"").Groups[1].Value);
+            .Where(box => Regex.IsMatch(WebForm.Attr(box.Value, test.Groups[2].Value), test.Groups[1].Value))
+            .Select(box => WebForm.Attr(box.Value, "name"));
         Assert.NotEmpty(page.Names("$ChkRemove"));
         Assert.Equal(page.Names("$ChkRemove"), picked);
     }

@@ -47,7 +47,7 @@ public sealed class WebForm
         return new WebForm(url, Http.GetStringAsync(url).Result);
     }
 
-    static string Attr(string tag, string name)
+    public static string Attr(string tag, string name)
     {
         Match m = Regex.Match(tag, "\\s" + name + "=\"([^\"]*)\"");
         return m.Success ? WebUtility.HtmlDecode(m.Groups[1].Value) : null;

@@ -98,8 +98,8 @@ Public Class OrdersGridTests
         ' select_deselectAll() keeps the checkboxes whose attribute (id or name) matches its pattern.
         Dim test As Match = Regex.Match(form.Html, "/(.+?)/\.test\(inputs\[i\]\.(\w+)\)")
         Dim picked = Regex.Matches(form.Html, "<input[^>]*type=""checkbox""[^>]*>").Cast(Of Match)() _
-            .Where(Function(box) Regex.IsMatch(Regex.Match(box.Value, "\s" & test.Groups(2).Value & "=""([^""]*)""").Groups(1).Value, test.Groups(1).Value)) _
-            .Select(Function(box) Regex.Match(box.Value, "name=""([^""]*)""").Groups(1).Value)
+            .Where(Function(box) Regex.IsMatch(WebForm.Attr(box.Value, test.Groups(2).Value), test.Groups(1).Value)) _
+            .Select(Function(box) WebForm.Attr(box.Value, "name"))
         Assert.NotEmpty(form.Names("$ChkRemove"))
         Assert.Equal(form.Names("$ChkRemove"), picked)
     End Sub

@@ -39,7 +39,7 @@ Public NotInheritable Class WebForm
         Return New WebForm(url, Http.GetStringAsync(url).Result)
     End Function
 
-    Private Shared Function Attr(ByVal tag As String, ByVal name As String) As String
+    Public Shared Function Attr(ByVal tag As String, ByVal name As String) As String
         Dim m As Match = Regex.Match(tag, "\s" & name & "=""([^""]*)""")
         Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), Nothing)
     End Function
