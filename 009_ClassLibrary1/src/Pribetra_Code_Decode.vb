@@ -13,7 +13,7 @@ Public Class Pribetra_Code_Decode
         Dim iv() As Byte = New Byte() {&HF0S, &H20S, &H2DS, &H1DS, 0S, &H4CS, &HADS, &H3BS}
         Dim String_key As String = key
         Dim String_to_encrypt As String = str
-        Dim bytesBuff() As Byte = Encoding.ASCII.GetBytes(String_to_encrypt)
+        Dim bytesBuff() As Byte = Encoding.UTF8.GetBytes(String_to_encrypt)
 
         ' Encripta Array de bytes
         tripleDesAlgorithm = New TripleDESCryptoServiceProvider()
@@ -41,7 +41,7 @@ Public Class Pribetra_Code_Decode
         tripleDesAlgorithm.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(String_key))
         tripleDesAlgorithm.IV = iv
         Dim encrypt() As Byte = tripleDesAlgorithm.CreateDecryptor().TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
-        Return Encoding.ASCII.GetString(encrypt)
+        Return Encoding.UTF8.GetString(encrypt)
 
     End Function
 

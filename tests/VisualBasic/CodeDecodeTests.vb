@@ -10,6 +10,7 @@ Public Class CodeDecodeTests
         Dim coded As String = Coder.CodeString("Hello, World", "secret")
         Assert.NotEqual("Hello, World", coded)
         Assert.Equal("Hello, World", Coder.DeCodeString(coded, "secret"))
+        Assert.Equal("Grüße, سلام", Coder.DeCodeString(Coder.CodeString("Grüße, سلام", "secret"), "secret"))
     End Sub
 
     <Fact>
