@@ -19,6 +19,7 @@ namespace Section_two
             if (FileUpload1.HasFile)
             {
 
+                if (File.Exists(Server.MapPath("Upload\\")+FileUpload1.FileName.ToString())) { Label1.Text = "This File Already Exists!"; return; }
                 FileUpload1.SaveAs(Server.MapPath("Upload\\")+FileUpload1.FileName.ToString());
 
                 Label1.Text = "This File Successfully Uploaded!"; 
@@ -40,6 +41,7 @@ namespace Section_two
                     if (!DI.Exists)
                         DI.Create();
 
+                    if (File.Exists(FolderPath+"\\"+FileUpload1.FileName.ToString())) { Label1.Text = "This File Already Exists!"; return; }
                     FileUpload1.SaveAs(FolderPath+"\\"+FileUpload1.FileName.ToString());
 
                     Label1.Text = "This File Successfully Uploaded!";

@@ -77,6 +77,13 @@ public class MailAndUploadTests
         WebForm page = Upload("BtnUpload", name, bytes);
         Assert.Equal("This File Successfully Uploaded!", Label(page, "Label1"));
         Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(Uploads, name)));
+
+        // A second file of the same name leaves the first; an uploaded page comes back as it was sent.
+        Assert.Equal("This File Already Exists!", Label(Upload("BtnUpload", name, new byte[] { 9 }), "Label1"));
+        Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(Uploads, name)));
+        string script = Guid.NewGuid().ToString("N") + ".aspx";
+        Upload("BtnUpload", script, Encoding.ASCII.GetBytes("<%= 6 * 7 %>"));
+        Assert.Equal("<%= 6 * 7 %>", WebForm.Http.GetStringAsync("http://127.0.0.1:8011/Upload/" + script).Result);
     }
 
     [Fact]
@@ -85,6 +92,8 @@ public class MailAndUploadTests
         string name = Guid.NewGuid().ToString("N") + ".txt";
         WebForm page = Upload("BtnUploadByDate", name, Encoding.ASCII.GetBytes("dated"));
         Assert.Equal("This File Successfully Uploaded!", Label(page, "Label1"));
+        Assert.Equal("dated", File.ReadAllText(Path.Combine(Uploads, DateTime.Now.ToShortDateString(), name)));
+        Assert.Equal("This File Already Exists!", Label(Upload("BtnUploadByDate", name, Encoding.ASCII.GetBytes("again")), "Label1"));
         Assert.Equal("dated", File.ReadAllText(Path.Combine(Uploads, DateTime.Now.ToShortDateString(), name)));
     }
 
