@@ -44,11 +44,47 @@ Public Class FarDateTests
     End Sub
 
     <Fact>
+    Public Sub CalendarOpensBelowTheBoxInsideItsPanel()
+        Dim form As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Drawing.Point(50, 40), .Size = New Drawing.Size(500, 400)}
+        Dim holder As New Panel With {.Name = "Holder", .Location = New Drawing.Point(200, 100), .Size = New Drawing.Size(200, 100)}
+        Dim other As New Panel With {.Name = "Other", .Location = New Drawing.Point(10, 10), .Size = New Drawing.Size(100, 50)}
+        Dim box As New FarDate With {.Location = New Drawing.Point(20, 30)}
+        holder.Controls.Add(box)
+        other.Controls.Add(New TextBox With {.Name = "Note", .Location = New Drawing.Point(5, 5)})
+        form.Controls.Add(holder)
+        form.Controls.Add(other)
+        form.Show()
+        Dim opened As Drawing.Point
+        Dim width As Integer
+        Dim user As New Timer With {.Interval = 100}
+        AddHandler user.Tick, Sub()
+                                  For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                      If TypeOf open Is AboutPropertyForm Then open.Close()
+                                      If TypeOf open Is FrmCalander Then opened = open.Location : width = open.Width : open.Close()
+                                  Next
+                              End Sub
+        user.Start()
+        box.CmdDate.PerformClick()
+        user.Stop()
+        Assert.Equal(form.Top + 100 + 30 + box.Height + 30, opened.Y)
+        Assert.Equal(form.Left + 200 + 20 + box.Width - width, opened.X)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub MiladiToShamsiConvertsKnownDates()
         Dim box As New FarDate
         Assert.Equal("1405/09/25", box.MiladiToShamsi(#12/16/2026#))
         Assert.Equal("1300/01/01", box.MiladiToShamsi(#3/21/1921#))
         Assert.Equal("1301/02/05", box.MiladiToShamsi(#3/21/1921#.AddDays(400)))
+        Assert.Equal("1301/01/01", box.MiladiToShamsi(#3/21/1922#))
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+            Assert.Equal("1405/09/25", box.MiladiToShamsi(#12/16/2026#))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
@@ -85,8 +121,10 @@ Public Class FarDateTests
     Public Sub LockedBoxTakesNoKeyAndSaleMaliFixesTheYear()
         Dim box As New FarDate
         box.SaleMali = "1403"
-        Assert.Equal("1403/##/##", box.MaskEdBox1.Mask)
+        Assert.StartsWith("1403/", box.Fdate)
+        box.Fdate = "1403/07/15"
         box.LockedFarDate = True
+        Assert.Equal("1403/07/15", box.Fdate)
         Assert.True(Press(box, "5"c, 5).Handled)
     End Sub
 

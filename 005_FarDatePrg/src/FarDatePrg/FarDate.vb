@@ -79,10 +79,10 @@ Public Class FarDate
         End Get
         Set(ByVal Value As Boolean)
             M_Locked = Value
-            ' The current text becomes the mask.
-            If M_Locked = True Then MaskEdBox1.Mask = MaskEdBox1.Text
+            ' The current text becomes the mask, each character escaped so that it stays literal.
+            If M_Locked = True Then MaskEdBox1.Mask = System.Text.RegularExpressions.Regex.Replace(MaskEdBox1.Text, ".", "\$0")
             ' Unlocking restores the mask that matches SaleMali.
-            If M_Locked = False And Trim(SaleMali) <> "" Then MaskEdBox1.Mask = (SaleMali & "/##/##")
+            If M_Locked = False And Trim(SaleMali) <> "" Then MaskEdBox1.Mask = (System.Text.RegularExpressions.Regex.Replace(SaleMali, ".", "\$0") & "/##/##")
             If M_Locked = False And Trim(SaleMali) = "" Then MaskEdBox1.Mask = "####/##/##"
         End Set
     End Property
@@ -113,9 +113,9 @@ Public Class FarDate
             If Len(Value) <> 4 And Trim(Value) <> "" Then MsgBox("Invalid Value", MsgBoxStyle.Critical) : Exit Property
             M_SaleMali = Value
             If Trim(M_SaleMali) <> "" Then
-                ' The year becomes literal text in the mask, so only the month and day can be
-                ' typed.
-                MaskEdBox1.Mask = (M_SaleMali & "/##/##")
+                ' The year becomes literal text in the mask (each digit escaped, as 0 and 9 are
+                ' mask characters), so only the month and day can be typed.
+                MaskEdBox1.Mask = (System.Text.RegularExpressions.Regex.Replace(M_SaleMali, ".", "\$0") & "/##/##")
             Else
                 MaskEdBox1.Mask = "####/##/##"
             End If
@@ -164,10 +164,7 @@ Public Class FarDate
 
         Dim Fdate As String
         Dim y As Integer
-        Fdate = d
-        ' The day is taken from characters 4-5 of the date's string form, so this relies on the
-        ' day sitting there in the current culture's short date format.
-        Fdate = Mid(Fdate, 4, 2)
+        Fdate = d.Day
         Dim ub = DateSerial(Year(d), Month(d), CInt(Fdate))
         Dim Days As Long = -DateDiff(DateInterval.Day, ub, #3/21/1921#)
         day1 = 1 : month1 = 1 : year1 = 1300        ' Shamsi 1300/1/1 == Miladi 1921/3/21
@@ -177,7 +174,7 @@ Public Class FarDate
         Dim dd As Integer
         Dim m As Integer
         Dim d1 As Integer
-        m = Days \ 366
+        m = Days \ 365
         ' Capped at 3 so the 366th day of the fourth year stays in that year instead of starting a
         ' fifth.
         If m = 4 Then m = m - 1
@@ -212,8 +209,7 @@ Public Class FarDate
     End Function
 
     Function today()
-        ' The first ten characters of Now are converted back to a Date before conversion.
-        today = MiladiToShamsi(Mid(Now, 1, 10))
+        today = MiladiToShamsi(Now.Date)
     End Function
 
     Private Sub MaskEdBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MaskEdBox1.KeyPress
@@ -241,7 +237,7 @@ Public Class FarDate
             ' Pos is the zero-based caret: 5 and 6 are the month digits, 8 and 9 the day digits.
             Dim Pos As Integer = MaskEdBox1.SelectionStart
             ' The first month digit may only be 0 or 1.
-            If Pos = 5 And Val(e.KeyChar) > 1 Then
+            If (Pos = 5 Or Pos = 4) And Val(e.KeyChar) > 1 Then
                 e.Handled = True
                 e.KeyChar = "_"
                 Exit Sub
@@ -339,7 +335,7 @@ Public Class FarDate
                 If Co.controls.count > 0 And Co.GetType.Name = "FarDate" = False Then
                     LeftControl = Co.left
                     TopControl = Co.top
-                    Co = SearchObject(Co, Name, True)
+                    If SearchObject(Co, Name, True) IsNot Nothing Then Exit For
                 End If
             Next
         End If
@@ -374,12 +370,14 @@ Public Class FarDate
             ' The chosen date is read back from FinalDate after the dialog closes.
             MaskEdBox1.Text = FinalDate
         End With
+        Fd.Dispose()
+        FarDate.Dispose()
 
         Exit Sub
     End Sub
     ''' <summary>
     ''' Depth-first search by Name. Returns Nothing when there is no match. It adds the left and top
-    ''' of each child whose subtree holds no match.
+    ''' of each container between tvn and the match.
     ''' </summary>
     Public Function SearchObject(ByVal tvn As Object, ByVal search As Object, ByVal searchByTag As Boolean)
         If searchByTag = True AndAlso tvn.name = search.ToString Then
@@ -391,10 +389,8 @@ Public Class FarDate
         For Each Ch In tvn.Controls
             Dim S As Object = SearchObject(Ch, search, searchByTag)
             If Not S Is Nothing Then
+                If Not S Is Ch Then LeftControl += Ch.left : TopControl += Ch.top
                 Return S
-            Else
-                LeftControl += Ch.left
-                TopControl += Ch.top
             End If
         Next
         Return Nothing
