@@ -16,6 +16,8 @@ Public Class WhoisTests
     Public Sub RegisteredComNameIsTakenAndAnotherFree()
         Assert.Equal(Taken, Check("example", ".COM"))
         Assert.Equal(Free, Check("unheard-of-name", ".COM"))
+        ' The whois server has closed its end by then; a connection the page left open waits in CLOSE_WAIT (08).
+        Assert.DoesNotContain(File.ReadAllLines("/proc/net/tcp"), Function(l) l.Contains(":002B 08 "))
     End Sub
 
     <Fact>

@@ -74,6 +74,8 @@ Public Class WebForm1
         ' ReadToEnd returns only after the server closes the connection.
         TcpStrRdr = New System.IO.StreamReader((TcpClt.GetStream), System.Text.Encoding.ASCII)
         Resp = System.Text.RegularExpressions.Regex.Replace(TcpStrRdr.ReadToEnd, Chr(10), "<br>")
+        TcpStrRdr.Close()
+        TcpClt.Close()
         'return response 
         Resp = Resp.ToLower
         ' Matching runs on the lowercased reply. Any other reply, including an empty one, reports
