@@ -53,9 +53,10 @@ Public Class home
             ' the shown name.
             strchildPiece = ddlChildPiece.SelectedValue.ToString
             strOrderID = txtOrderID.Text
-            ' An empty order ID is stored as 0. Non-numeric text makes Convert.ToInt32 throw
-            ' before the Try below is reached.
+            ' An empty order ID is stored as 0. Other text that is not a whole number is refused
+            ' with a message, and the add row keeps what was typed.
             If (strOrderID = String.Empty) Then strOrderID = "0"
+            If Not Integer.TryParse(strOrderID, Nothing) Then Response.Write("شماره باید عدد صحیح باشد") : Exit Sub
 
             strInsertNewDataSql = "INSERT INTO tblOrders(strOrganName,strPieceName,strSubPieceName,intPieceID) " & _
                                     "VALUES (?,?,?," & Convert.ToInt32(strOrderID) & ")"
@@ -106,9 +107,9 @@ Public Class home
 
     ''' <summary>
     ''' These fields last only one request. EditCommand sets them, and the BindData it calls raises
-    ''' ItemDataBound, which reads them.
+    ''' ItemDataBound, which reads them. On any other request they are empty.
     ''' </summary>
-    Private strOrgan, strParentPiece As String
+    Private strOrgan As String = "", strParentPiece As String = ""
     ''' <summary>
     ''' Starts empty so that Trim in DropDown_SelectedIndexChanged still works when the footer is
     ''' bound and no row is being edited.
@@ -140,7 +141,7 @@ Public Class home
     End Sub
 
     Private Sub DataGrid1_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridItemEventArgs) Handles DataGrid1.ItemDataBound
-        Response.Write(e.Item.ItemIndex)
+        Trace.Write(e.Item.ItemIndex)
         Dim strOrganSQL As String = "SELECT * FROM tblOrgan ORDER BY intID"
         Dim strPieceSQL As String = "SELECT * FROM tblParentPiece"
         Dim objDBConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Server.MapPath(".\Data\myDB.mdb"))
@@ -222,6 +223,7 @@ Public Class home
         strOrderID = txtOrderID.Text
         ' Input that is only whitespace counts as empty here and is stored as 0.
         If (strOrderID.Trim = String.Empty) Then strOrderID = "0"
+        If Not Integer.TryParse(strOrderID, Nothing) Then Response.Write("شماره باید عدد صحیح باشد") : Exit Sub
 
         ' update the database with the new values
         strUpdateDataSql = "UPDATE tblOrders " & _
@@ -232,9 +234,14 @@ Public Class home
         objDBCommand.Parameters.Add(New OleDbParameter("@strOrganName", strOrganName))
         objDBCommand.Parameters.Add(New OleDbParameter("@strPieceName", strParentPiece))
         objDBCommand.Parameters.Add(New OleDbParameter("@strSubPieceName", strchildPiece))
-        objDBConnection.Open()
-        objDBCommand.ExecuteNonQuery()
-        objDBConnection.Close()
+        Try
+            objDBConnection.Open()
+            objDBCommand.ExecuteNonQuery()
+        Catch DBException As OleDbException
+            Response.Write(DBException.Message.ToString)
+        Finally
+            If objDBConnection.State Then objDBConnection.Close()
+        End Try
         DataGrid1.ShowFooter = True
         DataGrid1.EditItemIndex = -1
         BindData()

@@ -56,6 +56,19 @@ Public Class OrdersGridTests
     End Sub
 
     <Fact>
+    Public Sub NumberThatIsNotWholeIsRefusedOnAddAndUpdate()
+        Dim form As WebForm = WebForm.Get(Page)
+        Dim refused As WebForm = Add(form, "1", "1", "Piston", "12a")
+        Assert.Contains("شماره باید عدد صحیح باشد", refused.Html)
+        Assert.Equal(form.Rows("ChkRemove").Count, refused.Rows("ChkRemove").Count)
+
+        form = form.Post(form.Button("ویرایش"), "ویرایش")
+        refused = form.Post(form.Name("$OrderID"), "12a", form.Button("ثبت"), "ثبت")
+        Assert.Contains("شماره باید عدد صحیح باشد", refused.Html)
+        Assert.Equal("12a", refused.Fields(refused.Name("$OrderID")))
+    End Sub
+
+    <Fact>
     Public Sub CancelLeavesEditMode()
         Dim form As WebForm = WebForm.Get(Page)
         form = form.Post(form.Button("ویرایش"), "ویرایش")
