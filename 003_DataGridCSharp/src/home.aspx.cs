@@ -21,9 +21,9 @@ public class home : System.Web.UI.Page
 		protected System.Web.UI.WebControls.DataGrid DataGrid1;
 		/// <summary>
 		/// These are set only by DataGrid1_EditCommand and read during the BindData it triggers in
-		/// the same request. On any other request strOrgan and strParentPiece are null.
+		/// the same request. On any other request they are empty, so nothing is preselected.
 		/// </summary>
-		private string strOrgan, strParentPiece, strChildPiece="";
+		private string strOrgan="", strParentPiece="", strChildPiece="";
 
 		private void Page_Load(object sender, System.EventArgs e)
 		{
@@ -49,8 +49,8 @@ public class home : System.Web.UI.Page
 				PieceName=Add_PieceList.SelectedItem.Text;
 				ChildPieceName=Add_ModelList.SelectedValue.ToString();
 				PieceID = TextBox1.Text;
-				// A blank number is stored as 0. Non-numeric text makes Convert.ToInt32 throw
-				// before the connection opens.
+				// A blank number is stored as 0. Other text that is not a whole number is refused
+				// with a message, and the add row keeps what was typed.
 				if (PieceID == string.Empty)
 				  PieceID="0";
 				String str;
@@ -58,7 +58,7 @@ public class home : System.Web.UI.Page
 				str="INSERT INTO tblOrders"+
 					"(strOrganName,strPieceName,strSubPieceName,intPieceID)"+
 					" VALUES (?,?,?,?)";
-				int PieceNumber = Convert.ToInt32(PieceID);
+				if (!int.TryParse(PieceID, out int PieceNumber)) { Response.Write("شماره باید عدد صحیح باشد"); return; }
 				// creates an OleDbConnection
 				OleDbConnection myConnection= new OleDbConnection( @"Provider=Microsoft.Jet.OLEDB.4.0;"+
 					@"Data Source=" + Server.MapPath(@".\Data\myDB.mdb"));
@@ -269,7 +269,7 @@ public class home : System.Web.UI.Page
 			str="UPDATE tblOrders SET strOrganName=?"+
 				",strPieceName=?,strSubPieceName=?,intPieceID=?"+
 				" Where intID=?";
-			int PieceNumber = Convert.ToInt32(PieceID);
+			if (!int.TryParse(PieceID, out int PieceNumber)) { Response.Write("شماره باید عدد صحیح باشد"); return; }
 			// The record key comes from the row's bound literal, with surrounding whitespace
 			// trimmed before parsing.
 			int RecordID = Convert.ToInt32(ItemNumber.Text.Trim());
@@ -282,9 +282,20 @@ public class home : System.Web.UI.Page
 			myCommand.Parameters.Add(new OleDbParameter("@PieceID", PieceNumber));
 			// Added last to match the final ? in the WHERE clause.
 			myCommand.Parameters.Add(new OleDbParameter("@ID", RecordID));
-			myConnection.Open();
-			myCommand.ExecuteNonQuery();
-			myConnection.Close();
+			try
+			{
+				myConnection.Open();
+				myCommand.ExecuteNonQuery();
+			}
+			catch (OleDbException ex)
+			{
+				Response.Write(ex.Message.ToString());
+			}
+			finally
+			{
+				if (myConnection.State != ConnectionState.Closed)
+					myConnection.Close();
+			}
 			DataGrid1.ShowFooter = true;
 			DataGrid1.EditItemIndex = -1;
 			BindData();

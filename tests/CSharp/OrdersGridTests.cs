@@ -63,6 +63,20 @@ public class OrdersGridTests
     }
 
     [Fact]
+    public void NumberThatIsNotWholeIsRefusedOnAddAndUpdate()
+    {
+        WebForm page = WebForm.Get(Page);
+        WebForm refused = Add(page, "1", "1", "Piston", "12a");
+        Assert.Contains("شماره باید عدد صحیح باشد", refused.Html);
+        Assert.Equal(page.Rows("ChkRemove").Count, refused.Rows("ChkRemove").Count);
+
+        page = page.Post(page.Button("ویرایش"), "ویرایش");
+        refused = page.Post(page.Name("$OrderID"), "12a", page.Button("ثبت"), "ثبت");
+        Assert.Contains("شماره باید عدد صحیح باشد", refused.Html);
+        Assert.Equal("12a", refused.Fields[refused.Name("$OrderID")]);
+    }
+
+    [Fact]
     public void CancelLeavesEditMode()
     {
         WebForm page = WebForm.Get(Page);
