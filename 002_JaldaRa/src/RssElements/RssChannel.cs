@@ -55,7 +55,7 @@ namespace JaldaRa.RssElements
             _title = title;
 
             //Link
-            if (String.IsNullOrEmpty(link.ToString().Trim())) { throw new BraleroArgumentNullException("link", "link can not be empty"); }
+            if (link == null || String.IsNullOrEmpty(link.ToString().Trim())) { throw new BraleroArgumentNullException("link", "link can not be empty"); }
             _link = link;
 
             //Description

@@ -29,13 +29,13 @@ namespace JaldaRa.RssElements
         public RssImage(Uri url, String title, Uri link)
         {
             //Url
-            if (String.IsNullOrEmpty(url.ToString().Trim())) { throw new BraleroArgumentNullException("url", "url can not be empty"); }
+            if (url == null || String.IsNullOrEmpty(url.ToString().Trim())) { throw new BraleroArgumentNullException("url", "url can not be empty"); }
             _url = url;
             //Title
             if (String.IsNullOrEmpty(title)) { throw new BraleroArgumentNullException("title", "title can not be empty"); }
             _title = title;
             //Link
-            if (String.IsNullOrEmpty(link.ToString().Trim())) { throw new BraleroArgumentNullException("link", "link can not be empty"); }
+            if (link == null || String.IsNullOrEmpty(link.ToString().Trim())) { throw new BraleroArgumentNullException("link", "link can not be empty"); }
             _link = link;
         }
         /// <summary>

@@ -28,7 +28,7 @@ namespace JaldaRa.RssElements
             _value = value;
 
             //Url
-            if (String.IsNullOrEmpty(url.ToString().Trim())) { throw new BraleroArgumentNullException("url", "url can not be empty"); }
+            if (url == null || String.IsNullOrEmpty(url.ToString().Trim())) { throw new BraleroArgumentNullException("url", "url can not be empty"); }
             // The url must have non-blank text.
             _url = url;
         }
