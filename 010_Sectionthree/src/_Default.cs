@@ -31,23 +31,24 @@ namespace Section_three
 		{
 			try
 			{
-				System.Net.Mail.MailMessage Message = new System.Net.Mail.MailMessage();
+				using (System.Net.Mail.MailMessage Message = new System.Net.Mail.MailMessage())
+				{
 
-				Message.From = new MailAddress("sender@mail.example");
+					Message.From = new MailAddress("sender@mail.example");
 
-				Message.To.Add(new MailAddress(TxtTo.Text));
+					Message.To.Add(new MailAddress(TxtTo.Text));
 
-				Message.Subject = TxtSubject.Text;
+					Message.Subject = TxtSubject.Text;
 
-				Message.Body = MailBody (TxtBody.Text);
+					Message.Body = MailBody (TxtBody.Text);
 
-				Message.BodyEncoding = System.Text.Encoding.UTF8;
+					Message.BodyEncoding = System.Text.Encoding.UTF8;
 
-				Message.IsBodyHtml = true;
+					Message.IsBodyHtml = true;
 
-				SmtpClient smtpClient = new SmtpClient("127.0.0.1");
-
-				smtpClient.Send(Message);
+					using (SmtpClient smtpClient = new SmtpClient("127.0.0.1"))
+						smtpClient.Send(Message);
+				}
 
 				Label4.Text = "Email Successfully Sent";
 
