@@ -60,7 +60,7 @@ namespace VALLERO.WebControls
 
                     /* This Allows Put Check In All CheckBox Controls In Respective Rows Using jAVA sCRIPT*/
                     Attributes.Add("onclick", "SelectAll('"
-                                            + ((CheckBox)grdvwRow.FindControl(ID)).ClientID
+                                            + grdvwRow.FindControl(ID).ClientID
                                             + "')");
                 }
                 // Each data row re-registers the highlight script under one key, so only the first
