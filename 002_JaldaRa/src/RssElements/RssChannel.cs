@@ -249,8 +249,7 @@ namespace JaldaRa.RssElements
         {
             // HtmlEncode escapes &, <, > and double quotes. This keeps element text and quoted
             // attribute values well-formed.
-            String XmlData = HttpUtility.HtmlEncode(input);
-            return XmlData;
+            return HttpUtility.HtmlEncode(input);
         }
         /// <summary>
         /// Builds the whole document as one string. The required channel elements come first, then
@@ -273,19 +272,17 @@ namespace JaldaRa.RssElements
             #endregion
             #region Optional
             //Categories
-            foreach (RssCategory Cat in this.Categories)
+            foreach (RssCategory category in this.Categories)
             {
-                RssCategory item = Cat as RssCategory;
-
                 // An empty Domain writes a bare category. Otherwise Domain goes into the domain
                 // attribute.
-                if (String.IsNullOrEmpty(item.Domain))
+                if (String.IsNullOrEmpty(category.Domain))
                 {
-                    Data.AppendLine(String.Format(@"<category>{0}</category>", ConvertToXmlFormat(item.Value)));
+                    Data.AppendLine(String.Format(@"<category>{0}</category>", ConvertToXmlFormat(category.Value)));
                 }
                 else
                 {
-                    Data.AppendLine(String.Format(@"<category domain=""{0}"">{1}</category>", ConvertToXmlFormat(item.Domain), ConvertToXmlFormat(item.Value)));
+                    Data.AppendLine(String.Format(@"<category domain=""{0}"">{1}</category>", ConvertToXmlFormat(category.Domain), ConvertToXmlFormat(category.Value)));
                 }
             }
             //Language
@@ -406,10 +403,8 @@ namespace JaldaRa.RssElements
                     }
                 }
                 //Categories
-                foreach (RssCategory Cat in item.Categories)
+                foreach (RssCategory ItemCat in item.Categories)
                 {
-                    RssCategory ItemCat = Cat as RssCategory;
-
                     if (String.IsNullOrEmpty(ItemCat.Domain))
                     {
                         Data.AppendLine(String.Format(@"<category>{0}</category>", ConvertToXmlFormat(ItemCat.Value)));
