@@ -47,7 +47,7 @@ public class home : System.Web.UI.Page
 				// text.
 				OrganName=Add_OrganList.SelectedItem.Text;
 				PieceName=Add_PieceList.SelectedItem.Text;
-				ChildPieceName=Add_ModelList.SelectedValue.ToString();
+				ChildPieceName=Add_ModelList.SelectedValue;
 				PieceID = TextBox1.Text;
 				// A blank number is stored as 0. Other text that is not a whole number is refused
 				// with a message, and the add row keeps what was typed.
@@ -82,7 +82,7 @@ public class home : System.Web.UI.Page
 				{
 					// The error text goes into the page output, and the finally block still
 					// rebinds.
-					Response.Write(ex.Message.ToString());
+					Response.Write(ex.Message);
 				}
 				finally
 				{
@@ -151,7 +151,7 @@ public class home : System.Web.UI.Page
       // These must be read before BindData rebuilds the rows. Cells 0 to 2 show the current
       // category, part and sub-part as bound literal text, and ItemDataBound uses them to
       // preselect the edit row's lists.
-      strOrgan =((DataBoundLiteralControl)e.Item.Cells[0].Controls[0]).Text.ToString();
+      strOrgan =((DataBoundLiteralControl)e.Item.Cells[0].Controls[0]).Text;
 			strParentPiece=((DataBoundLiteralControl)e.Item.Cells[1].Controls[0]).Text;
 			strChildPiece=((DataBoundLiteralControl)e.Item.Cells[2].Controls[0]).Text;
 
@@ -212,7 +212,7 @@ public class home : System.Web.UI.Page
 				}
 				catch (Exception ex)
 				{
-					Response.Write(ex.Message.ToString());
+					Response.Write(ex.Message);
 				}
 			}
 
@@ -243,7 +243,7 @@ public class home : System.Web.UI.Page
 
 				catch (Exception ex)
 				{
-					Response.Write(ex.Message.ToString());
+					Response.Write(ex.Message);
 				}
 			}
 
@@ -259,7 +259,7 @@ public class home : System.Web.UI.Page
 			TextBox TextBox1 = (TextBox)e.Item.FindControl("OrderID");
 			OrganName=DropOrganList.SelectedItem.Text;
 			PieceName=DropPieceList.SelectedItem.Text;
-			SubPieceName=DropModelList.SelectedValue.ToString();
+			SubPieceName=DropModelList.SelectedValue;
 			PieceID = TextBox1.Text;
 			if (PieceID.Trim() == string.Empty)
 				PieceID="0";
@@ -289,7 +289,7 @@ public class home : System.Web.UI.Page
 			}
 			catch (OleDbException ex)
 			{
-				Response.Write(ex.Message.ToString());
+				Response.Write(ex.Message);
 			}
 			finally
 			{
@@ -305,27 +305,27 @@ public class home : System.Web.UI.Page
 			// Selectioned changed Event
 			DropDownList CurrentDropDownList = (DropDownList)sender;
 			// get the selected items key value
-			int strSubPieceTypeID = Convert.ToInt32(CurrentDropDownList.SelectedValue.ToString());
+			int SubPieceTypeID = Convert.ToInt32(CurrentDropDownList.SelectedValue);
 			//create the SELECT COMMAND using the SELECTED KEY VALUE
-			string SelectCommand = "SELECT * FROM tblChildPiece WHERE intID=" +strSubPieceTypeID;
+			string SelectCommand = "SELECT * FROM tblChildPiece WHERE intID=" +SubPieceTypeID;
 			// set a reference to the Parent TableCell in the DataGridItem Object using "Parent" property
 			DataGridItem TheGridItem = (DataGridItem)CurrentDropDownList.Parent.Parent;
 			// The third cell's second control is the sub-part list, and it is the list filled
 			// here.
-			DropDownList DropOrganList = (DropDownList)TheGridItem.Cells[2].Controls[1];
+			DropDownList DropModelList = (DropDownList)TheGridItem.Cells[2].Controls[1];
 			OleDbConnection MyConnection= new OleDbConnection(
 				@"Provider=Microsoft.Jet.OLEDB.4.0;"+@"Data Source=" + Server.MapPath(@".\Data\myDB.mdb"));
 			OleDbDataAdapter MyDataAdapter = new OleDbDataAdapter(SelectCommand,MyConnection);
 			DataSet myDataset = new DataSet();
 			MyDataAdapter.Fill(myDataset,"tblChildPiece");
-			DropOrganList.DataSource = myDataset.Tables[0].DefaultView;
-			DropOrganList.DataTextField = "strSubPieceName";  
+			DropModelList.DataSource = myDataset.Tables[0].DefaultView;
+			DropModelList.DataTextField = "strSubPieceName";  
 			// Value equals text, so SelectedValue at insert and update yields the sub-part name.
-			DropOrganList.DataValueField = "strSubPieceName"; 
-			DropOrganList.DataBind();
+			DropModelList.DataValueField = "strSubPieceName"; 
+			DropModelList.DataBind();
 			// Preselects the sub-part captured in EditCommand. With no match, the first item stays
 			// selected.
-			ListItem Item2 = DropOrganList.Items.FindByText(strChildPiece.Trim());
+			ListItem Item2 = DropModelList.Items.FindByText(strChildPiece.Trim());
 			if (Item2 != null)
 				Item2.Selected = true;
 
@@ -368,7 +368,7 @@ public class home : System.Web.UI.Page
 
 				catch (OleDbException ex) 
 				{
-					Response.Write(ex.Message.ToString());
+					Response.Write(ex.Message);
 				}
 				finally
 				{
@@ -387,8 +387,7 @@ public class home : System.Web.UI.Page
 				// row holding the select-all button.
 				for (int i = 0; i <= 4; i++)
 				{
-					TableCell MyCell =  e.Item.Cells[i];  
-					MyCell.RowSpan=2;
+					e.Item.Cells[i].RowSpan=2;
 				}
 				 
 				LiteralControl MyLit = new LiteralControl();
