@@ -79,7 +79,7 @@ namespace VALLERO.WebControls
                     //設置控件屬性以便於腳本處理與顯示設置
                     //唯一添加事件
                     Attributes.Add("onclick", string.Format("SelectAll('{0}','{1}',{2},'{3}', '{4}', '{5}', '{6}')",
-                        ((CheckBox)row.FindControl(ID)).ClientID,
+                        row.FindControl(ID).ClientID,
                         gridView.ClientID,
                         CellIndex,
                         affectRowClass,
