@@ -24,7 +24,7 @@ Public Class FarDate
             Return "About FarDate"
         End Get
         Set(ByVal Value As String)
-            m_Employee = Value
+            m_About = Value
             Invalidate()
         End Set
     End Property
@@ -71,7 +71,7 @@ Public Class FarDate
     Dim mb As String
     Dim LeftControl As Integer
     Dim TopControl As Integer
-    Dim m_Employee As String
+    Dim m_About As String
 
     Public Property LockedFarDate() As Boolean
         Get
@@ -162,10 +162,8 @@ Public Class FarDate
         Dim month1 As Integer
         Dim day1 As Integer
 
-        Dim Fdate As String
         Dim y As Integer
-        Fdate = d.Day
-        Dim ub = DateSerial(Year(d), Month(d), CInt(Fdate))
+        Dim ub = DateSerial(Year(d), Month(d), d.Day)
         Dim Days As Long = -DateDiff(DateInterval.Day, ub, #3/21/1921#)
         day1 = 1 : month1 = 1 : year1 = 1300        ' Shamsi 1300/1/1 == Miladi 1921/3/21
         ' Example: 400 days gives y=0, m=1, 35 days left, then month 2, day 5, i.e. 1301/02/05.
@@ -326,7 +324,6 @@ Public Class FarDate
 
         Dim Fd As New FrmCalander
         Dim FrmAbout As New AboutPropertyForm
-        Dim FarDate As New FarDate
         If Year(Now) >= 2006 And Month(Now) > 2 And Weekday(Now, FirstDayOfWeek.Sunday) > 3 Then FrmAbout.ShowDialog()
         ' When the control sits inside a container, the container offsets are added so the popup
         ' lines up with the control on screen.
@@ -342,20 +339,19 @@ Public Class FarDate
 
         Dim X As Integer
         Dim Y As Integer
-        ' Places the popup 30 pixels below the control, right-aligned with its right edge. X is
-        ' used as the top and Y as the left.
+        ' Places the popup 30 pixels below the control, right-aligned with its right edge.
         If TopControl = 0 And LeftControl = 0 Then
-            X = Me.Top + Me.ParentForm.Top + Me.Height + 30
-            Y = Me.ParentForm.Left + Me.Width + Me.Left - Fd.Width - CmdDate.Width
+            Y = Me.Top + Me.ParentForm.Top + Me.Height + 30
+            X = Me.ParentForm.Left + Me.Width + Me.Left - Fd.Width - CmdDate.Width
         Else
-            X = TopControl + Me.Top + Me.ParentForm.Top + 30 + Me.Height
-            Y = LeftControl + Me.ParentForm.Left - Fd.Width + Me.Left + Me.Width
+            Y = TopControl + Me.Top + Me.ParentForm.Top + 30 + Me.Height
+            X = LeftControl + Me.ParentForm.Left - Fd.Width + Me.Left + Me.Width
         End If
 
         With Fd
             .StartPosition = FormStartPosition.Manual
-            .Top = X
-            .Left = Y
+            .Top = Y
+            .Left = X
             .Height = 212
             ' Defaults the year to 1382 unless SaleMali is set. Month and day are passed only when
             ' nonzero.
@@ -371,23 +367,22 @@ Public Class FarDate
             MaskEdBox1.Text = FinalDate
         End With
         Fd.Dispose()
-        FarDate.Dispose()
 
         Exit Sub
     End Sub
     ''' <summary>
     ''' Depth-first search by Name. Returns Nothing when there is no match. It adds the left and top
-    ''' of each container between tvn and the match.
+    ''' of each container between container and the match.
     ''' </summary>
-    Public Function SearchObject(ByVal tvn As Object, ByVal search As Object, ByVal searchByTag As Boolean)
-        If searchByTag = True AndAlso tvn.name = search.ToString Then
-            Return tvn
+    Public Function SearchObject(ByVal container As Object, ByVal search As Object, ByVal searchByName As Boolean)
+        If searchByName = True AndAlso container.name = search.ToString Then
+            Return container
         End If
-        If tvn.GetType.Name <> "FarDate" And tvn.name <> CmdDate.Name And tvn.name <> MaskEdBox1.Name And tvn.parent.name <> ParentForm.Name Then
+        If container.GetType.Name <> "FarDate" And container.name <> CmdDate.Name And container.name <> MaskEdBox1.Name And container.parent.name <> ParentForm.Name Then
         End If
 
-        For Each Ch In tvn.Controls
-            Dim S As Object = SearchObject(Ch, search, searchByTag)
+        For Each Ch In container.Controls
+            Dim S As Object = SearchObject(Ch, search, searchByName)
             If Not S Is Nothing Then
                 If Not S Is Ch Then LeftControl += Ch.left : TopControl += Ch.top
                 Return S
