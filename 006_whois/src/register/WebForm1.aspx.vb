@@ -39,22 +39,22 @@ Public Class WebForm1
             StrSvr = "whois.internic.net"
             ' The query is one line ending in CR LF, for example "example" and ".COM" give
             ' "example.COM" followed by CR LF.
-            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
+            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & vbCrLf
 
         ElseIf (DDLstSuffix.SelectedItem.Value = ".ORG") Then
             StrSvr = "whois.publicinterestregistry.net"
-            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
+            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & vbCrLf
         ElseIf (DDLstSuffix.SelectedItem.Value = ".BIZ") Then
             StrSvr = "whois.neulevel.biz"
-            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
+            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & vbCrLf
 
         ElseIf (DDLstSuffix.SelectedItem.Value = ".INFO") Then
             StrSvr = "whois.afilias.info"
-            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
+            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & vbCrLf
 
         ElseIf (DDLstSuffix.SelectedItem.Value = ".IR" OrElse DDLstSuffix.SelectedItem.Value = ".CO.IR" OrElse DDLstSuffix.SelectedItem.Value = ".NET.IR" OrElse DDLstSuffix.SelectedItem.Value = ".ID.IR") Then
             StrSvr = "whois.nic.ir"
-            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & "" & Chr(13) & "" & Chr(10) & ""
+            StrDomain = TxtDomainName.Text.Trim & DDLstSuffix.SelectedItem.Value & vbCrLf
         End If
 
     End Sub
@@ -73,7 +73,7 @@ Public Class WebForm1
         TcpStr.Write(ArrDomain, 0, StrDomain.Length)
         ' ReadToEnd returns only after the server closes the connection.
         TcpStrRdr = New System.IO.StreamReader((TcpClt.GetStream), System.Text.Encoding.ASCII)
-        Resp = System.Text.RegularExpressions.Regex.Replace(TcpStrRdr.ReadToEnd, Chr(10), "<br>")
+        Resp = System.Text.RegularExpressions.Regex.Replace(TcpStrRdr.ReadToEnd, vbLf, "<br>")
         TcpStrRdr.Close()
         TcpClt.Close()
         'return response 
