@@ -51,7 +51,7 @@ Public Class home
             strParentPiece = ddlParentPiece.SelectedItem.Text
             ' The sub-piece list uses strSubPieceName as both text and value, so SelectedValue is
             ' the shown name.
-            strchildPiece = ddlChildPiece.SelectedValue.ToString
+            strchildPiece = ddlChildPiece.SelectedValue
             strOrderID = txtOrderID.Text
             ' An empty order ID is stored as 0. Other text that is not a whole number is refused
             ' with a message, and the add row keeps what was typed.
@@ -71,7 +71,7 @@ Public Class home
                 objDBConnection.Open()
                 objDBCommand.ExecuteNonQuery()
             Catch DBException As OleDbException
-                Response.Write(DBException.Message.ToString)
+                Response.Write(DBException.Message)
             Finally
                 ' ConnectionState.Closed is 0, so this closes the connection only if Open
                 ' succeeded.
@@ -121,11 +121,11 @@ Public Class home
         'so save the values in a local variable or add them to a hidden field
         DataGrid1.ShowFooter = False
         'Note: ITemplate columns use DataBoundLiteralControl for databound columns and Button for Buttoncolumns
-        strOrgan = CType(CType(CType(e.Item, TableRow).Cells(0), TableCell).Controls(0), DataBoundLiteralControl).Text
+        strOrgan = CType(e.Item.Cells(0).Controls(0), DataBoundLiteralControl).Text
         ' Each of the first three template cells must start with its data-bound literal, or these
         ' casts fail.
-        strParentPiece = CType(CType(CType(e.Item, TableRow).Cells(1), TableCell).Controls(0), DataBoundLiteralControl).Text
-        strChildPiece = CType(CType(CType(e.Item, TableRow).Cells(2), TableCell).Controls(0), DataBoundLiteralControl).Text
+        strParentPiece = CType(e.Item.Cells(1).Controls(0), DataBoundLiteralControl).Text
+        strChildPiece = CType(e.Item.Cells(2).Controls(0), DataBoundLiteralControl).Text
 
         ' The index must be set before BindData so that this row renders from its edit template.
         DataGrid1.EditItemIndex = e.Item.ItemIndex
@@ -146,8 +146,8 @@ Public Class home
         Dim strPieceSQL As String = "SELECT * FROM tblParentPiece"
         Dim objDBConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Server.MapPath(".\Data\myDB.mdb"))
         If e.Item.ItemType = ListItemType.EditItem Then
-            Dim ddlOrganList As DropDownList = CType(CType(CType(e.Item, TableRow).Cells(0), TableCell).FindControl("OrganDropDown"), DropDownList)
-            Dim ddlParentPiece As DropDownList = CType(CType(CType(e.Item, TableRow).Cells(1), TableCell).FindControl("PieceDropDown"), DropDownList)
+            Dim ddlOrganList As DropDownList = CType(e.Item.Cells(0).FindControl("OrganDropDown"), DropDownList)
+            Dim ddlParentPiece As DropDownList = CType(e.Item.Cells(1).FindControl("PieceDropDown"), DropDownList)
             Try
                 ' databind the dropdownlists 
                 Dim objOrganAdapter As New OleDbDataAdapter(strOrganSQL, objDBConnection)
@@ -177,12 +177,12 @@ Public Class home
                 DropDown_SelectedIndexChanged(ddlParentPiece, e)
 
             Catch ex As Exception
-                Response.Write(ex.Message.ToString)
+                Response.Write(ex.Message)
             End Try
         ElseIf e.Item.ItemType = ListItemType.Footer Then
             ' if the Footer is displayed, databind dropdownlists and select the 1st item 
-            Dim ddlOrganList As DropDownList = CType(CType(CType(e.Item, TableRow).Cells(0), TableCell).FindControl("Add_OrganDropDown"), DropDownList)
-            Dim ddlParentPiece As DropDownList = CType(CType(CType(e.Item, TableRow).Cells(1), TableCell).FindControl("Add_PieceDropDown"), DropDownList)
+            Dim ddlOrganList As DropDownList = CType(e.Item.Cells(0).FindControl("Add_OrganDropDown"), DropDownList)
+            Dim ddlParentPiece As DropDownList = CType(e.Item.Cells(1).FindControl("Add_PieceDropDown"), DropDownList)
             Try
                 Dim objOrganAdapter As New OleDbDataAdapter(strOrganSQL, objDBConnection)
                 Dim dsOrganData As New DataSet
@@ -204,7 +204,7 @@ Public Class home
                 DropDown_SelectedIndexChanged(ddlParentPiece, e)
 
             Catch ex As Exception
-                Response.Write(ex.Message.ToString)
+                Response.Write(ex.Message)
             End Try
         End If
     End Sub
@@ -219,7 +219,7 @@ Public Class home
         Dim strOrganName, strParentPiece, strchildPiece, strUpdateDataSql, strOrderID As String
         strOrganName = ddlOrganList.SelectedItem.Text
         strParentPiece = ddlParentPiece.SelectedItem.Text
-        strchildPiece = ddlChildPiece.SelectedValue.ToString
+        strchildPiece = ddlChildPiece.SelectedValue
         strOrderID = txtOrderID.Text
         ' Input that is only whitespace counts as empty here and is stored as 0.
         If (strOrderID.Trim = String.Empty) Then strOrderID = "0"
@@ -238,7 +238,7 @@ Public Class home
             objDBConnection.Open()
             objDBCommand.ExecuteNonQuery()
         Catch DBException As OleDbException
-            Response.Write(DBException.Message.ToString)
+            Response.Write(DBException.Message)
         Finally
             If objDBConnection.State Then objDBConnection.Close()
         End Try
@@ -257,11 +257,11 @@ Public Class home
         ' tblChildPiece.intID is matched to the piece's ID, so several sub-pieces can share it.
         ' For example, piece value 3 gives WHERE intID=3. An empty piece list gives an empty
         ' SelectedValue, and Convert.ToInt32 throws.
-        Dim strChildItemSQL As String = "SELECT * FROM tblChildPiece WHERE intID=" & Convert.ToInt32(ddlSelectedItem.SelectedValue.ToString)
+        Dim strChildItemSQL As String = "SELECT * FROM tblChildPiece WHERE intID=" & Convert.ToInt32(ddlSelectedItem.SelectedValue)
 
         Dim dgCurPieceCell As TableCell = CType(ddlSelectedItem.Parent, TableCell)
         Dim dgCurItem As DataGridItem = CType(dgCurPieceCell.Parent, DataGridItem)
-        Dim dgCurChildPieceDDL As DropDownList = CType(CType(dgCurItem, TableRow).Cells(2).Controls(1), DropDownList)
+        Dim dgCurChildPieceDDL As DropDownList = CType(dgCurItem.Cells(2).Controls(1), DropDownList)
 
         Dim objDBConnection As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Server.MapPath(".\Data\myDB.mdb"))
         Dim objChildPieceAdapter As New OleDbDataAdapter(strChildItemSQL, objDBConnection)
@@ -297,7 +297,7 @@ Public Class home
             ChkRemove = CType(objDataGridItem.FindControl("ChkRemove"), CheckBox)
             If ChkRemove.Checked = True Then
                 bSelected = True
-                objItem = CType(CType(objDataGridItem, DataGridItem).FindControl("ItemNumRemove").Controls(0), DataBoundLiteralControl)
+                objItem = CType(objDataGridItem.FindControl("ItemNumRemove").Controls(0), DataBoundLiteralControl)
                 ' Rows 4 and 9 checked give "4,9," here. The trailing comma is cut off before the
                 ' IN list.
                 strSelectedIDs = strSelectedIDs + objItem.Text + ","
@@ -313,7 +313,7 @@ Public Class home
                 objDBConnection.Open()
                 objDBCommand.ExecuteNonQuery()
             Catch DBException As OleDbException
-                Response.Write(DBException.Message.ToString)
+                Response.Write(DBException.Message)
             Finally
                 If objDBConnection.State Then objDBConnection.Close()
                 BindData()
@@ -330,13 +330,11 @@ Public Class home
 
             'Merging Header's first row cells
             Dim HeadRCellCnt As Byte
-            Dim HeadTCell As TableCell
             ' The first five header cells span two rows. The sixth cell gets the title and, nested
             ' below it, the select-all button.
             For HeadRCellCnt = 0 To 4
 
-                HeadTCell = CType(e.Item, TableRow).Cells(HeadRCellCnt)
-                HeadTCell.RowSpan = 2
+                e.Item.Cells(HeadRCellCnt).RowSpan = 2
 
             Next
 
@@ -345,7 +343,7 @@ Public Class home
             strDeleteButtonTitle.Text = "حذف"
 
             'Appending the new delete button title to the first row's last cell
-            CType(e.Item, TableRow).Cells(5).Controls.Add(strDeleteButtonTitle)
+            e.Item.Cells(5).Controls.Add(strDeleteButtonTitle)
 
             'Create a new row item outside the datagrid
             Dim objNewRow As TableRow = New DataGridItem(0, 0, ListItemType.Header)
@@ -366,20 +364,20 @@ Public Class home
             objCell.BackColor = FromArgb(Int32.Parse("5A49A7", System.Globalization.NumberStyles.AllowHexSpecifier))
             objNewRow.Controls.Add(objCell)
             'Append the new row to the datagrid's last cell
-            CType(e.Item, TableRow).Cells(5).Controls.Add(objNewRow)
+            e.Item.Cells(5).Controls.Add(objNewRow)
         ElseIf e.Item.ItemType = ListItemType.Item Or _
              e.Item.ItemType = ListItemType.AlternatingItem Then
 
-            'Coloring the Delete button
-            Dim btnDelete As Button = CType(e.Item.Cells(4).Controls(0), Button)
-            btnDelete.BackColor = FromKnownColor(KnownColor.LightCoral)
-            btnDelete.BorderWidth = Unit.Pixel(1)
-            btnDelete.Attributes.Add("Style", "Font-Family:Tahoma; Font-Size:11px")
+            'Coloring the Edit button
+            Dim btnEdit As Button = CType(e.Item.Cells(4).Controls(0), Button)
+            btnEdit.BackColor = FromKnownColor(KnownColor.LightCoral)
+            btnEdit.BorderWidth = Unit.Pixel(1)
+            btnEdit.Attributes.Add("Style", "Font-Family:Tahoma; Font-Size:11px")
 
         ElseIf e.Item.ItemType = ListItemType.Footer Then
             ' Returning false from confirmDelete stops the click from posting back.
-            Dim btnEdit As Button = CType(e.Item.Cells(5).Controls(1), Button)
-            btnEdit.Attributes.Add("onclick", "return confirmDelete();")
+            Dim btnDelete As Button = CType(e.Item.Cells(5).Controls(1), Button)
+            btnDelete.Attributes.Add("onclick", "return confirmDelete();")
 
             ' Add New Item
             Dim btnAdd As New Button
@@ -394,7 +392,7 @@ Public Class home
             btnAdd.Attributes.Add("Style", "Font-Family:Tahoma; Font-Size:11px")
 
 
-            CType(e.Item.Cells(4), TableCell).Controls.Add(btnAdd)
+            e.Item.Cells(4).Controls.Add(btnAdd)
 
 
         End If
