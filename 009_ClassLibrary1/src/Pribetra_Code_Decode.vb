@@ -11,14 +11,12 @@ Public Class Pribetra_Code_Decode
         Dim hashMD5 As MD5CryptoServiceProvider
 
         Dim iv() As Byte = New Byte() {&HF0S, &H20S, &H2DS, &H1DS, 0S, &H4CS, &HADS, &H3BS}
-        Dim String_key As String = key
-        Dim String_to_encrypt As String = str
-        Dim bytesBuff() As Byte = Encoding.UTF8.GetBytes(String_to_encrypt)
+        Dim bytesBuff() As Byte = Encoding.UTF8.GetBytes(str)
 
         ' Encripta Array de bytes
         tripleDesAlgorithm = New TripleDESCryptoServiceProvider()
         hashMD5 = New MD5CryptoServiceProvider()
-        tripleDesAlgorithm.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(String_key))
+        tripleDesAlgorithm.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(key))
         tripleDesAlgorithm.IV = iv
         Dim encrypt() As Byte = tripleDesAlgorithm.CreateEncryptor().TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
         Return Convert.ToBase64String(encrypt, 0, encrypt.Length)
@@ -31,17 +29,15 @@ Public Class Pribetra_Code_Decode
         Dim hashMD5 As MD5CryptoServiceProvider
 
         Dim iv() As Byte = New Byte() {&HF0S, &H20S, &H2DS, &H1DS, 0S, &H4CS, &HADS, &H3BS}
-        Dim String_key As String = key
-        Dim String_to_encrypt As String = str
-        Dim bytesBuff() As Byte = Convert.FromBase64String(String_to_encrypt)
+        Dim bytesBuff() As Byte = Convert.FromBase64String(str)
 
         ' Decripta Array de bytes
         tripleDesAlgorithm = New TripleDESCryptoServiceProvider()
         hashMD5 = New MD5CryptoServiceProvider()
-        tripleDesAlgorithm.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(String_key))
+        tripleDesAlgorithm.Key = hashMD5.ComputeHash(Encoding.ASCII.GetBytes(key))
         tripleDesAlgorithm.IV = iv
-        Dim encrypt() As Byte = tripleDesAlgorithm.CreateDecryptor().TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
-        Return Encoding.UTF8.GetString(encrypt)
+        Dim decrypt() As Byte = tripleDesAlgorithm.CreateDecryptor().TransformFinalBlock(bytesBuff, 0, bytesBuff.Length)
+        Return Encoding.UTF8.GetString(decrypt)
 
     End Function
 
