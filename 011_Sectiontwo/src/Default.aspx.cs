@@ -19,8 +19,8 @@ namespace Section_two
             if (FileUpload1.HasFile)
             {
 
-                if (File.Exists(Server.MapPath("Upload\\")+FileUpload1.FileName.ToString())) { Label1.Text = "This File Already Exists!"; return; }
-                FileUpload1.SaveAs(Server.MapPath("Upload\\")+FileUpload1.FileName.ToString());
+                if (File.Exists(Server.MapPath("Upload\\")+FileUpload1.FileName)) { Label1.Text = "This File Already Exists!"; return; }
+                FileUpload1.SaveAs(Server.MapPath("Upload\\")+FileUpload1.FileName);
 
                 Label1.Text = "This File Successfully Uploaded!"; 
 
@@ -41,8 +41,8 @@ namespace Section_two
                     if (!DI.Exists)
                         DI.Create();
 
-                    if (File.Exists(FolderPath+"\\"+FileUpload1.FileName.ToString())) { Label1.Text = "This File Already Exists!"; return; }
-                    FileUpload1.SaveAs(FolderPath+"\\"+FileUpload1.FileName.ToString());
+                    if (File.Exists(FolderPath+"\\"+FileUpload1.FileName)) { Label1.Text = "This File Already Exists!"; return; }
+                    FileUpload1.SaveAs(FolderPath+"\\"+FileUpload1.FileName);
 
                     Label1.Text = "This File Successfully Uploaded!";
 
