@@ -372,7 +372,7 @@ Public Class FarDate
     End Sub
     ''' <summary>
     ''' Depth-first search by Name. Returns Nothing when there is no match. It adds the left and top
-    ''' of each container between container and the match.
+    ''' of each container between the one passed in and the match.
     ''' </summary>
     Public Function SearchObject(ByVal container As Object, ByVal search As Object, ByVal searchByName As Boolean)
         If searchByName = True AndAlso container.name = search.ToString Then
